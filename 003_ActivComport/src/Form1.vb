@@ -270,7 +270,13 @@ Partial Public Class Form1
         ' Without this check, Process.Start would fail on a missing file. It opens the file with
         ' its associated program.
         If System.IO.File.Exists(textLogfile.Text) Then
-            System.Diagnostics.Process.Start(textLogfile.Text)
+            ' Mono's shell execute can't open a document, so on Unix the desktop's opener is
+            ' started with the file's full path.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                System.Diagnostics.Process.Start("xdg-open", """" & System.IO.Path.GetFullPath(textLogfile.Text) & """")
+            Else
+                System.Diagnostics.Process.Start(textLogfile.Text)
+            End If
         End If
     End Sub
 
