@@ -15,7 +15,11 @@ WebApplication:004_WebApplication/src:WebForm1.aspx activecomportclient:005_acti
 serialportserver:006_serialportserver/src:"
 
 install() {
-    command -v mono socat nginx fastcgi-mono-server4 Xvfb xdg-open >/dev/null && return
+    local tool
+    for tool in mono socat nginx fastcgi-mono-server4 Xvfb xdg-open; do
+        command -v "$tool" >/dev/null || break
+    done
+    command -v "$tool" >/dev/null && return
     apt-get update
     DEBIAN_FRONTEND=noninteractive apt-get install -y mono-complete mono-fastcgi-server4 nginx-light socat xvfb xdg-utils
 }
@@ -64,6 +68,7 @@ http {
 }
 EOF
     nginx -p "$RUN" -c "$RUN/nginx.conf"
+    for i in $(seq 100); do (exec 3<> "/dev/tcp/127.0.0.1/$((PORT + 1))") 2>/dev/null && break; sleep 0.2; done
     for app in $APPS; do
         IFS=: read -r name folder page <<< "$app"
         echo "http://127.0.0.1:$PORT/$name/$page"
