@@ -29,8 +29,8 @@ build() {
 }
 
 stop() {
-    for pid in "$RUN"/*.pid; do [ -e "$pid" ] && kill "$(cat "$pid")" 2>/dev/null; rm -f "$pid"; done
-    return 0
+    set +e
+    for pid in "$RUN"/*.pid; do kill "$(cat "$pid" 2>/dev/null)" 2>/dev/null; rm -f "$pid"; done
 }
 
 start_device() {
