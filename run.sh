@@ -41,10 +41,12 @@ start_device() {
 }
 
 start_web() {
-    local applications="" name folder page
+    local applications="" addresses="" name folder page
     for app in $APPS; do
         IFS=: read -r name folder page <<< "$app"
         applications="$applications,/$name:$ROOT/$folder"
+        addresses="$addresses
+http://127.0.0.1:$PORT/$name/$page"
     done
     MONO_IOMAP=all fastcgi-mono-server4 "/applications=${applications#,}" "/socket=tcp:127.0.0.1:$((PORT + 1))" \
         > "$RUN/fastcgi.log" 2>&1 & echo $! > "$RUN/fastcgi.pid"
@@ -69,10 +71,7 @@ http {
 EOF
     nginx -p "$RUN" -c "$RUN/nginx.conf"
     for i in $(seq 100); do (exec 3<> "/dev/tcp/127.0.0.1/$((PORT + 1))") 2>/dev/null && break; sleep 0.2; done
-    for app in $APPS; do
-        IFS=: read -r name folder page <<< "$app"
-        echo "http://127.0.0.1:$PORT/$name/$page"
-    done
+    echo "${addresses#?}"
 }
 
 case "$1" in
