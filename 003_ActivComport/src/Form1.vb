@@ -165,9 +165,9 @@ Partial Public Class Form1
         End If
 
         If (comboFormat.Text = "n,8,1") Then
-            m_objComport.DataBits = m_objComport.asDATABITS_DEFAULT
-            m_objComport.StopBits = m_objComport.asSTOPBITS_DEFAULT
-            m_objComport.Parity = m_objComport.asPARITY_DEFAULT
+            m_objComport.DataBits = m_objComport.asDATABITS_8
+            m_objComport.StopBits = m_objComport.asSTOPBITS_1
+            m_objComport.Parity = m_objComport.asPARITY_NONE
         End If
 
         If (comboFormat.Text = "e,7,1") Then

@@ -97,6 +97,10 @@ Public Class Form1Tests
         Submit("e71")
         WaitFor(Function() Received.Length = 1)
         Assert.Equal({"e71"}, Received)
+        Find(Of ComboBox)("comboFormat").SelectedItem = "n,8,1"
+        Click("buttonUpdate")
+        Assert.Equal("ERROR: 0 : Success", Result)
+        Assert.Equal({8, 1, 0}, {form.m_objComport.DataBits, form.m_objComport.StopBits, form.m_objComport.Parity})
     End Sub
 
     <Fact>

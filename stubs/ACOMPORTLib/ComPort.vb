@@ -22,10 +22,12 @@ Public Interface ComPort
     ReadOnly Property asFLOWCONTROL_DISABLE As Integer
     ReadOnly Property asDATABITS_DEFAULT As Integer
     ReadOnly Property asDATABITS_7 As Integer
+    ReadOnly Property asDATABITS_8 As Integer
     ReadOnly Property asSTOPBITS_DEFAULT As Integer
     ReadOnly Property asSTOPBITS_1 As Integer
     ReadOnly Property asPARITY_DEFAULT As Integer
     ReadOnly Property asPARITY_EVEN As Integer
+    ReadOnly Property asPARITY_NONE As Integer
     Function GetDeviceCount() As Integer
     Function GetDevice(ByVal index As Integer) As String
     Sub Open()
@@ -105,10 +107,12 @@ Public Class ComPortClass
     Public ReadOnly Property asFLOWCONTROL_DISABLE As Integer = 1 Implements ComPort.asFLOWCONTROL_DISABLE
     Public ReadOnly Property asDATABITS_DEFAULT As Integer = 0 Implements ComPort.asDATABITS_DEFAULT
     Public ReadOnly Property asDATABITS_7 As Integer = 7 Implements ComPort.asDATABITS_7
+    Public ReadOnly Property asDATABITS_8 As Integer = 8 Implements ComPort.asDATABITS_8
     Public ReadOnly Property asSTOPBITS_DEFAULT As Integer = 0 Implements ComPort.asSTOPBITS_DEFAULT
     Public ReadOnly Property asSTOPBITS_1 As Integer = System.IO.Ports.StopBits.One Implements ComPort.asSTOPBITS_1
     Public ReadOnly Property asPARITY_DEFAULT As Integer = 0 Implements ComPort.asPARITY_DEFAULT
     Public ReadOnly Property asPARITY_EVEN As Integer = System.IO.Ports.Parity.Even Implements ComPort.asPARITY_EVEN
+    Public ReadOnly Property asPARITY_NONE As Integer = System.IO.Ports.Parity.None Implements ComPort.asPARITY_NONE
 
     ' The machine's serial devices, less those that serve as its console.
     Public Function GetDeviceCount() As Integer Implements ComPort.GetDeviceCount
