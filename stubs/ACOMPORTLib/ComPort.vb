@@ -274,7 +274,7 @@ Public Class ComPortClass
         Dim flow As Handshake = If(hardware, If(software, Handshake.RequestToSendXOnXOff, Handshake.RequestToSend),
                                    If(software, Handshake.XOnXOff, Handshake.None))
         Dim ok As Boolean = set_attributes(m_fd, If(BaudRate = 0, DEFAULT_BAUDRATE, BaudRate), CType(Parity, Parity),
-                                           If(DataBits = 0, 8, DataBits), CType(If(StopBits = 0, 1, StopBits), StopBits), flow)
+                                           If(DataBits = 0, asDATABITS_8, DataBits), CType(If(StopBits = 0, asSTOPBITS_1, StopBits), StopBits), flow)
         m_lastError = If(ok, 0, ERR_SETTINGS)
         Return ok
     End Function
